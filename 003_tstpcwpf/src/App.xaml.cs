@@ -1,0 +1,6 @@
+namespace tstpcwpf
+{
+    public partial class Application : System.Windows.Application
+    {
+    }
+}

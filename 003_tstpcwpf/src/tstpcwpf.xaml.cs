@@ -1,0 +1,141 @@
+using System;
+using System.Diagnostics;
+using System.Windows;
+using System.Windows.Threading;
+using Microsoft.VisualBasic;
+
+namespace tstpcwpf
+{
+    public partial class wpfPC : Window
+    {
+        private double TIM;
+        private double PROC;
+        private double TEKPOS;
+        private double DLIN;
+        private double OLDPOS;
+        private bool START;
+        private bool KONEC;
+        private DispatcherTimer timSEC;
+
+        public wpfPC()
+        {
+            Loaded += wpfPC_Loaded;
+            InitializeComponent();
+        }
+
+        private void wpfPC_Loaded(object sender, RoutedEventArgs e)
+        {
+            timSEC = new DispatcherTimer();
+            timSEC.Tick += timSEC_Tick;
+            timSEC.Interval = new TimeSpan(0, 0, 0, 0, 100);
+            START = false;
+            KONEC = false;
+            DLIN = 64;
+            cmbVVOD.Content = "Число" + Conversion.Str(DLIN);
+        }
+
+        private void cmbEXIT_Click(object sender, RoutedEventArgs e)
+        {
+            Environment.Exit(0);
+        }
+
+        private void cmbSTART_Click(object sender, RoutedEventArgs e)
+        {
+            // A second click while running asks the loop to stop instead of starting again.
+            if (START)
+            {
+                KONEC = true;
+            }
+            else
+            {
+                KONEC = false;
+                TESTPROG();
+            }
+        }
+
+        private void cmbVVOD_Click(object sender, RoutedEventArgs e)
+        {
+            string text = Interaction.InputBox("Введите число циклов", "", "");
+            if (!string.IsNullOrEmpty(text))
+            {
+                // Val returns 0 for non-numeric text, so a bad entry makes the loops run zero
+                // times.
+                DLIN = Conversion.Val(text);
+                cmbVVOD.Content = "Число" + Conversion.Str(DLIN);
+            }
+        }
+
+        private void timSEC_Tick(object sender, EventArgs e)
+        {
+            // Iterations done since the previous 100 ms tick.
+            lblSKOR.Content = Conversion.Str(TEKPOS - OLDPOS);
+            lblPROC.Content = Conversion.Str(PROC);
+            lblTIME.Content = Conversion.Str(TIM);
+            OLDPOS = TEKPOS;
+        }
+
+        private void TESTPROG()
+        {
+            OLDPOS = 0;
+            cmbSTART.Content = "СТОП";
+            START = true;
+            double a, b, c, d;
+            // Seconds from the high-resolution counter, taken as the base for elapsed time.
+            double startTime = (double)Stopwatch.GetTimestamp() / Stopwatch.Frequency;
+            timSEC.Start();
+
+            double lastA = DLIN - 1;
+            for (a = 0; a <= lastA; a++)
+            {
+                double lastB = DLIN - 1;
+                for (b = 0; b <= lastB; b++)
+                {
+                    double lastC = DLIN - 1;
+                    for (c = 0; c <= lastC; c++)
+                    {
+                        // Flat index of the current iteration; with DLIN 64, a=1 b=2 c=3 gives
+                        // 3+128+4096=4227.
+                        TEKPOS = c + DLIN * b + DLIN * DLIN * a;
+                        // Percent done runs 0 up to just under 100, since the final index is
+                        // DLIN^3-1.
+                        PROC = TEKPOS / Math.Pow(DLIN, 3) * 100;
+                        d = Math.Sin(a) * Math.Cos(b) * Math.Exp(c / DLIN);
+                        TIM = (double)Stopwatch.GetTimestamp() / Stopwatch.Frequency - startTime;
+                        // Pumping here is the only way a СТОП click can set KONEC while the loop
+                        // runs; the check right after then ends all three loops.
+                        DoEvents();
+                        if (KONEC)
+                        {
+                            break;
+                        }
+                    }
+                    if (KONEC)
+                    {
+                        break;
+                    }
+                }
+                if (KONEC)
+                {
+                    break;
+                }
+            }
+
+            timSEC.Stop();
+            cmbSTART.Content = "СТАРТ";
+            START = false;
+            KONEC = true;
+        }
+
+        private void DoEvents()
+        {
+            // Runs queued dispatcher work at Background priority or higher, so timer ticks,
+            // repaints and clicks are handled before returning. The loop runs on the UI thread and
+            // would otherwise freeze the window.
+            System.Windows.Application.Current.Dispatcher.Invoke(DispatcherPriority.Background, new Action(doNothing));
+        }
+
+        private void doNothing()
+        {
+        }
+    }
+}
