@@ -15,9 +15,9 @@ namespace Microsoft.SmallBasic.Library
 
         private string Text => text ?? "";
 
-        private bool IsNumber => double.TryParse(Text, NumberStyles.Float, CultureInfo.InvariantCulture, out _);
+        private bool IsNumber(out double number) => double.TryParse(Text, NumberStyles.Float, CultureInfo.InvariantCulture, out number);
 
-        internal double Number => double.TryParse(Text, NumberStyles.Float, CultureInfo.InvariantCulture, out double number) ? number : 0;
+        internal double Number => IsNumber(out double number) ? number : 0;
 
         public static implicit operator Primitive(string text) => new Primitive(text);
 
@@ -25,7 +25,7 @@ namespace Microsoft.SmallBasic.Library
 
         private static Primitive Truth(bool value) => value ? "True" : "False";
 
-        public static Primitive operator +(Primitive a, Primitive b) => a.IsNumber && b.IsNumber ? a.Number + b.Number : (Primitive)(a.Text + b.Text);
+        public static Primitive operator +(Primitive a, Primitive b) => a.IsNumber(out double x) && b.IsNumber(out double y) ? x + y : (Primitive)(a.Text + b.Text);
 
         public static Primitive operator -(Primitive a, Primitive b) => a.Number - b.Number;
 
@@ -33,7 +33,7 @@ namespace Microsoft.SmallBasic.Library
 
         public static Primitive operator /(Primitive a, Primitive b) => a.Number / b.Number;
 
-        public static Primitive operator ==(Primitive a, Primitive b) => Truth(a.IsNumber && b.IsNumber ? a.Number == b.Number : a.Text == b.Text);
+        public static Primitive operator ==(Primitive a, Primitive b) => Truth(a.IsNumber(out double x) && b.IsNumber(out double y) ? x == y : a.Text == b.Text);
 
         public static Primitive operator !=(Primitive a, Primitive b) => Truth(!ConvertToBoolean(a == b));
 
