@@ -79,27 +79,27 @@ namespace tstpcwpf
             OLDPOS = 0;
             cmbSTART.Content = "СТОП";
             START = true;
-            double a, b, c, d;
+            double I, J, K, ZNAC;
             // Seconds from the high-resolution counter, taken as the base for elapsed time.
             double startTime = (double)Stopwatch.GetTimestamp() / Stopwatch.Frequency;
             timSEC.Start();
 
-            double lastA = DLIN - 1;
-            for (a = 0; a <= lastA; a++)
+            double lastI = DLIN - 1;
+            for (I = 0; I <= lastI; I++)
             {
-                double lastB = DLIN - 1;
-                for (b = 0; b <= lastB; b++)
+                double lastJ = DLIN - 1;
+                for (J = 0; J <= lastJ; J++)
                 {
-                    double lastC = DLIN - 1;
-                    for (c = 0; c <= lastC; c++)
+                    double lastK = DLIN - 1;
+                    for (K = 0; K <= lastK; K++)
                     {
-                        // Flat index of the current iteration; with DLIN 64, a=1 b=2 c=3 gives
+                        // Flat index of the current iteration; with DLIN 64, I=1 J=2 K=3 gives
                         // 3+128+4096=4227.
-                        TEKPOS = c + DLIN * b + DLIN * DLIN * a;
+                        TEKPOS = K + DLIN * J + DLIN * DLIN * I;
                         // Percent done runs 0 up to just under 100, since the final index is
                         // DLIN^3-1.
                         PROC = TEKPOS / Math.Pow(DLIN, 3) * 100;
-                        d = Math.Sin(a) * Math.Cos(b) * Math.Exp(c / DLIN);
+                        ZNAC = Math.Sin(I) * Math.Cos(J) * Math.Exp(K / DLIN);
                         TIM = (double)Stopwatch.GetTimestamp() / Stopwatch.Frequency - startTime;
                         // Pumping here is the only way a СТОП click can set KONEC while the loop
                         // runs; the check right after then ends all three loops.
