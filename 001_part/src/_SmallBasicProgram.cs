@@ -82,11 +82,11 @@ internal sealed class _SmallBasicProgram {
     tt = Clock.ElapsedMilliseconds;
     Timer.Resume();
     i = 0;
-    while (Primitive.ConvertToBoolean((i <= dlin - 1))) {
+    while (Primitive.ConvertToBoolean(i <= dlin - 1)) {
       j = 0;
-      while (Primitive.ConvertToBoolean((j <= dlin - 1))) {
+      while (Primitive.ConvertToBoolean(j <= dlin - 1)) {
         k = 0;
-        while (Primitive.ConvertToBoolean((k <= dlin - 1))) {
+        while (Primitive.ConvertToBoolean(k <= dlin - 1)) {
           // Linear index of the current cell in the dlin×dlin×dlin space, with k varying fastest;
           // for example, with dlin 64, i=1, j=2, k=3 gives 3 + 128 + 4096 = 4227.
           tekpos = k + dlin * j + dlin * dlin * i;
